@@ -181,7 +181,7 @@ Public Class frmMain
     Public Function StartRecoding() As Boolean
         Try
             ' Stops any previous worker first so only one thread fills the model.
-            StopReloadThread()
+            StopRecording()
             'Clear the data
             arrayListModel.Clear()
             ' Reset only after the old thread is gone, otherwise that thread would keep running
