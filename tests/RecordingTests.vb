@@ -59,6 +59,10 @@ Public Class RecordingTests
         Try
             Assert.True(PumpUntilDrawn(model, 375))
             Dim count = model.Count
+            ' The worker changes the lists only on the form's thread, so they stay still while it is busy.
+            Thread.Sleep(700)
+            Assert.Equal(count, model.Count)
+            Assert.True(PumpUntilDrawn(model, count + 125))
             Assert.Equal(0, count Mod 125)
             Assert.Equal(0.0, model.GetY(0)(0))
             For index = 0 To count - 1

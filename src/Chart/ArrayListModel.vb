@@ -125,6 +125,10 @@ Public Class ArraylistModel
     ''' </summary>
     '''   
     Public Sub AddXY(ByVal xValue As Double, ByVal yValue() As Double)
+        If frmParent.InvokeRequired Then
+            frmParent.Invoke(New MethodInvoker(Sub() AddXY(xValue, yValue)))
+            Return
+        End If
         xData.Add(xValue)
         yData.Add(yValue)
         InvokeRaiseListChanged()
@@ -136,7 +140,11 @@ Public Class ArraylistModel
     ''' </summary>
     '''   
     Public Sub AddRange(ByVal xValues As ArrayList, ByVal yValues As ArrayList)
-        ' The lists change on the calling thread, and only the event is marshalled.
+        ' The lists change on the form's thread, where the chart reads them.
+        If frmParent.InvokeRequired Then
+            frmParent.Invoke(New MethodInvoker(Sub() AddRange(xValues, yValues)))
+            Return
+        End If
         xData.AddRange(xValues)
         yData.AddRange(yValues)
         InvokeRaiseListChanged()
@@ -148,6 +156,10 @@ Public Class ArraylistModel
     ''' </summary>
     '''    
     Public Sub Clear()
+        If frmParent.InvokeRequired Then
+            frmParent.Invoke(New MethodInvoker(AddressOf Clear))
+            Return
+        End If
         xData.Clear()
         yData.Clear()
         InvokeRaiseListChanged()

@@ -327,8 +327,9 @@ Public Class frmMain
             If (invokeErrorDelegate Is Nothing) Then
                 invokeErrorDelegate = New ErrorDelegate(AddressOf ErrorOccured)
             End If
-            ' Marshals to the UI thread, where StopRecording and MsgBox must run.
-            Me.Invoke(invokeErrorDelegate, New Object() {message})
+            ' Marshals to the UI thread, where StopRecording and MsgBox must run. It does not wait,
+            ' so the worker ends before StopRecording joins it.
+            Me.BeginInvoke(invokeErrorDelegate, New Object() {message})
         End If
     End Sub
     Private Sub ErrorOccured(ByVal message As String)
