@@ -125,7 +125,7 @@ Public Class frmMain
         ccPLCData.Font = New Font("Arial", 12, FontStyle.Regular, GraphicsUnit.Point)
 
         'Some interior settings
-        ccPLCData.ChartInterior = New Syncfusion.Drawing.BrushInfo(New BrushInfo(GradientStyle.None, System.Drawing.Color.Black, System.Drawing.Color.White))
+        ccPLCData.ChartInterior = New BrushInfo(GradientStyle.None, System.Drawing.Color.Black, System.Drawing.Color.White)
 
         'Hide all partial labels
         ccPLCData.ChartArea.HidePartialLabels = True

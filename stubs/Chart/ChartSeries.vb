@@ -53,10 +53,6 @@ Namespace Syncfusion.Drawing
             Me.foreColor = foreColor
             Me.backColor = backColor
         End Sub
-
-        Public Sub New(ByVal brush As BrushInfo)
-            Me.New(brush.style, brush.foreColor, brush.backColor)
-        End Sub
     End Class
 
 End Namespace
